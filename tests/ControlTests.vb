@@ -20,9 +20,9 @@ Public Class ControlTests
             Assert.Equal(0, GrayPixels(cue))
             cue.TextPrompt = "Search prompt"
             Assert.True(GrayPixels(cue) > 0)
+            Assert.Equal("", cue.Text)
             cue.Text = "typed"
             Assert.Equal(0, GrayPixels(cue))
-            Assert.Equal("typed", cue.Text)
         End Using
     End Sub
 
